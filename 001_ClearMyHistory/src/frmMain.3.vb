@@ -32,7 +32,7 @@ Partial Public Class frmMain
 
             sysDir2 = Environment.SystemDirectory.ToString()
             ''
-            Dim drivech As String = sysDir2.Substring(0, 1)
+            Dim drivech As String = Strings.Left(sysDir2, 1)
             ' Only drives C and D set userProfile. A system directory on any other drive leaves it
             ' unchanged.
             If drivech.Equals("C") Then ''its c Drive

@@ -1534,6 +1534,21 @@ namespace Talterex.WinForms.Controls.ShortcutBarBase
 			UpdateCursor(-1, -1);
 		}
 
+		protected override void OnParentChanged(EventArgs e)
+		{
+			// The constructor makes the handle before the bar has a parent. It is dropped and
+			// made again under the new parent, so the bar shows inside it on every platform.
+			if (IsHandleCreated && Parent != null)
+			{
+				if (Parent.IsHandleCreated)
+					RecreateHandle();
+				else
+					DestroyHandle();
+			}
+
+			base.OnParentChanged(e);
+		}
+
 		protected override void OnCreateControl()
 		{
 			base.OnCreateControl();
