@@ -5,17 +5,23 @@ Imports xcore
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Starts the program as globals.Main does, short of the message loop, and answers its message
-''' boxes.
+''' Starts the program as globals.Main does, short of the message loop, and answers its dialogs.
 ''' </summary>
 Friend Module Program
 
     ''' <summary>
-    ''' Runs Main's steps in a scratch working folder and returns the main window.
+    ''' Runs Main's steps in a new scratch working folder and returns the main window.
     ''' </summary>
     Function Start(ByVal ParamArray args() As String) As frmMain
         Dim folder As String = Path.Combine(Path.GetTempPath(), "cmh-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
+        Return StartIn(folder, args)
+    End Function
+
+    Function StartIn(ByVal folder As String, ByVal ParamArray args() As String) As frmMain
+        For Each old As frmMain In Application.OpenForms.OfType(Of frmMain)().ToArray()
+            old.Dispose()
+        Next
         Environment.CurrentDirectory = folder
         core.AppContext = New MyAppContext
         globals.startup_args = args
@@ -37,25 +43,26 @@ Friend Module Program
     End Function
 
     ''' <summary>
-    ''' Runs action; each message box it opens is read and answered with reply. Returns the texts.
+    ''' Runs action; each message box or About box it opens is read and answered with reply.
+    ''' Returns what they said.
     ''' </summary>
     Function Answer(ByVal action As Action, Optional ByVal reply As DialogResult = DialogResult.OK) As List(Of String)
         Dim texts As New List(Of String)
         Dim done As Boolean = False
-        Dim watcher As New Threading.Thread(Sub()
-                                               While Not done
-                                                   Threading.Thread.Sleep(100)
-                                                   For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
-                                                       If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
-                                                           Dim box As Form = f
-                                                           box.Invoke(Sub()
-                                                                          texts.Add(Field(Of String)(box, "msgbox_text"))
-                                                                          box.DialogResult = reply
-                                                                      End Sub)
-                                                       End If
-                                                   Next
-                                               End While
-                                           End Sub)
+        Dim watcher As New Threading.Thread(
+            Sub()
+                While Not done
+                    Threading.Thread.Sleep(100)
+                    For Each box As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                        If box.Visible AndAlso (box.GetType().Name = "MessageBoxForm" OrElse TypeOf box Is frmAbout) Then
+                            box.Invoke(Sub()
+                                           texts.Add(If(TypeOf box Is frmAbout, CType(box, frmAbout).lblInfo.Text, Field(Of String)(box, "msgbox_text")))
+                                           box.DialogResult = reply
+                                       End Sub)
+                        End If
+                    Next
+                End While
+            End Sub)
         watcher.Start()
         Try
             action()

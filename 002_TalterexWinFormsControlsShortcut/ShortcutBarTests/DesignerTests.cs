@@ -1,0 +1,36 @@
+using System.ComponentModel;
+using System.ComponentModel.Design;
+using System.Windows.Forms;
+using Talterex.WinForms.Controls.ShortcutBarBase;
+using Xunit;
+
+public class DesignerTests
+{
+    [Fact]
+    public void VerbsAddAndMovePanesAndSyncTheSelection()
+    {
+        DesignSurface surface = new DesignSurface();
+        surface.BeginLoad(typeof(Form));
+        IDesignerHost host = (IDesignerHost)surface.GetService(typeof(IDesignerHost));
+        ShortcutBar bar = (ShortcutBar)host.CreateComponent(typeof(ShortcutBar));
+        ((Form)host.RootComponent).Controls.Add(bar);
+
+        DesignerVerbCollection verbs = host.GetDesigner(bar).Verbs;
+        verbs[0].Invoke();
+        verbs[0].Invoke();
+        Assert.Equal(2, bar.Panes.Count);
+        ShortcutBarPane second = bar.Panes[1];
+        Assert.Same(second, bar.SelectedPane);
+        Assert.Equal(second.Name, second.Text);
+
+        host.GetDesigner(second).Verbs[0].Invoke();
+        Assert.Same(second, bar.Panes[0]);
+
+        ISelectionService selection = (ISelectionService)surface.GetService(typeof(ISelectionService));
+        selection.SetSelectedComponents(new object[] { bar.Panes[1] });
+        Assert.Same(bar.Panes[1], bar.SelectedPane);
+
+        host.DestroyComponent(bar.Panes[1]);
+        Assert.Single(bar.Panes);
+    }
+}
