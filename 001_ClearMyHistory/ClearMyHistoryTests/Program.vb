@@ -13,7 +13,7 @@ Friend Module Program
     ''' Runs Main's steps in a new scratch working folder and returns the main window.
     ''' </summary>
     Function Start(ByVal ParamArray args() As String) As frmMain
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "cmh-" & Guid.NewGuid().ToString("N"))
+        Dim folder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "work", Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
         Return StartIn(folder, args)
     End Function

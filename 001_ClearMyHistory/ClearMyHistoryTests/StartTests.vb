@@ -31,7 +31,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub SavedStateAndSettingsAreReadBackAtStart()
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "cmh-state")
+        Dim folder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "work", "state")
         Directory.CreateDirectory(folder)
         File.WriteAllText(Path.Combine(folder, "CurrentState.xml"), "<CurrentState><SaveState><ControlName>chkFireDelCook</ControlName><Checked>True</Checked></SaveState>" &
                           "<SaveState><ControlName>chkIEDelCook</ControlName><Checked>False</Checked></SaveState></CurrentState>")

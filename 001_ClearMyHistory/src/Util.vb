@@ -52,9 +52,9 @@ Public Class Util
        ByVal FileName As String) As Boolean
     End Function
 
-    Private Declare Auto Sub SHAddToRecentDocs Lib "shell32.dll" (ByVal uFlags As Integer, ByVal pv As String)
+    Private Declare Auto Sub SHAddToRecentDocs Lib "shell32.dll" (ByVal uFlags As Integer, <MarshalAs(UnmanagedType.LPTStr)> ByVal pv As String)
 
-    Private Declare Auto Function SHEmptyRecycleBin Lib "shell32.dll" Alias "SHEmptyRecycleBinA" (ByVal hwnd As IntPtr, ByVal pszRootPath As String, ByVal dwFlags As Integer) As Integer
+    Private Declare Auto Function SHEmptyRecycleBin Lib "shell32.dll" Alias "SHEmptyRecycleBinA" (ByVal hwnd As IntPtr, <MarshalAs(UnmanagedType.LPTStr)> ByVal pszRootPath As String, ByVal dwFlags As Integer) As Integer
 
     Private Declare Auto Function SHQueryRecycleBin Lib "shell32" Alias "SHQueryRecycleBinA" (ByVal pszRootPath As String, ByRef pSHQueryRBInfo As SHQUERYRBINFO) As Integer
 

@@ -7,11 +7,11 @@ Public Class CheckVersion
     Public Shared Function iCheck_Office_Version_Installed(ByVal appName As String) As String
         Dim appCurVer As String = ""
         If appName = "excel" Then
-            appCurVer = "\Excel.Application\CurVer"
+            appCurVer = "Excel.Application\CurVer"
         ElseIf appName = "word" Then
-            appCurVer = "\Word.Application\CurVer"
+            appCurVer = "Word.Application\CurVer"
         ElseIf appName = "powerpoint" Then
-            appCurVer = "\PowerPoint.Application\CurVer"
+            appCurVer = "PowerPoint.Application\CurVer"
         End If
         Dim key As RegistryKey = Nothing
         Dim appId As String = String.Empty
