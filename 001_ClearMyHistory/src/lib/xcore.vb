@@ -132,7 +132,7 @@ Namespace Global.xcore
         End Sub
 
         Private Shared Sub Show(ByVal ex As Exception)
-            MessageBox.Show(ex.ToString(), Application.ProductName & " - Unexpected error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.GetType().Name & ": " & ex.Message, Application.ProductName & " - Unexpected error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Sub
     End Class
 End Namespace
