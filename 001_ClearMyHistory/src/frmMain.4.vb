@@ -844,7 +844,7 @@ Partial Public Class frmMain
 
     End Sub
 #Region "Scheduler"
-    Private Sub dtEveryHour_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub dtEveryHour_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles dtEveryHour.Validating
         ' Converts the two pickers to milliseconds. For example, 1 h 30 min gives 1 × 3,600,000 +
         ' 30 × 60,000 = 5,400,000. The largest value, 23 h 59 min, is 86,340,000, which fits in an
         ' Integer.
@@ -862,7 +862,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub dtEveryMinute_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub dtEveryMinute_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles dtEveryMinute.Validating
         ' Uses the same calculation as dtEveryHour_Validating, so the interval is recomputed from
         ' both pickers whichever one loses focus.
         EveryHour = Convert.ToDateTime(Me.dtEveryHour.Value).Hour * 60 * 60 * 1000
@@ -878,8 +878,8 @@ Partial Public Class frmMain
     End Sub
     Private Sub tmScheduler_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmScheduler.Tick
 
-        ' When chkClearEveryDay is unchecked, ticks still arrive but do nothing.
-        If Me.chkClearEveryDay.Checked Then
+        ' When chkEveryHour is unchecked, ticks still arrive but do nothing.
+        If Me.chkEveryHour.Checked Then
             Me.Cursor = Cursors.WaitCursor
             Me.pbCleanUp.Visible = True
             ' Disabling then calling Start leaves tmClearAll running and restarts its countdown
