@@ -18,6 +18,12 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub UnexpectedErrorsAreShown()
+        UnhandledExceptionManager.AddHandler()
+        Assert.Equal({"InvalidOperationException: boom"}, Answer(Sub() Application.OnThreadException(New InvalidOperationException("boom"))))
+    End Sub
+
+    <Fact>
     Public Sub SelectingAPaneShowsOnlyItsPanel()
         Dim main As frmMain = Start()
         main.sideBarMenu.SelectedPane = main.sbpFirefox

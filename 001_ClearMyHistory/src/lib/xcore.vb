@@ -126,7 +126,6 @@ Namespace Global.xcore
     ''' </summary>
     Public Class UnhandledExceptionManager
         Public Shared Sub [AddHandler]()
-            Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
             AddHandler Application.ThreadException, Sub(s, e) Show(e.Exception)
             AddHandler AppDomain.CurrentDomain.UnhandledException, Sub(s, e) Show(CType(e.ExceptionObject, Exception))
         End Sub
