@@ -1536,15 +1536,10 @@ namespace Talterex.WinForms.Controls.ShortcutBarBase
 
 		protected override void OnParentChanged(EventArgs e)
 		{
-			// The constructor makes the handle before the bar has a parent. It is dropped and
-			// made again under the new parent, so the bar shows inside it on every platform.
-			if (IsHandleCreated && Parent != null)
-			{
-				if (Parent.IsHandleCreated)
-					RecreateHandle();
-				else
-					DestroyHandle();
-			}
+			// The constructor makes the handle before the bar has a parent. It is dropped, so the
+			// parent makes it again inside itself when its own handle is made.
+			if (IsHandleCreated && Parent != null && !Parent.IsHandleCreated)
+				DestroyHandle();
 
 			base.OnParentChanged(e);
 		}

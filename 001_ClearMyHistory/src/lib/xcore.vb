@@ -46,7 +46,7 @@ Namespace Global.xcore
         ''' The screen's DPI against the 96 DPI the forms were designed at.
         ''' </summary>
         Public Sub getScales(ByRef scaleX As Double, ByRef scaleY As Double)
-            Using g As Graphics = Graphics.FromImage(New Bitmap(1, 1))
+            Using g As Graphics = Graphics.FromHwnd(IntPtr.Zero)
                 scaleX = g.DpiX / 96
                 scaleY = g.DpiY / 96
             End Using

@@ -12,9 +12,6 @@ namespace Talterex.WinForms.Common
         {
             try
             {
-                if (lf == null)
-                    lf = new Win32API.LOGFONT();
-
                 SystemFonts.IconTitleFont.ToLogFont(lf);
                 return lf.lfHeight != 0;
             }
