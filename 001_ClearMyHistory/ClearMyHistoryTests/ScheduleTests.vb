@@ -5,16 +5,11 @@ Imports ClearMyHistory
 Imports ClearHistoryLib
 
 ''' <summary>
-''' Save, Clear All, the scheduler and the hotkey, on a main window showing its Scheduler panel.
+''' Save, Clear All, the scheduler and the hotkey, on a fresh main window whose Scheduler panel was never shown.
 ''' </summary>
 Public Class ScheduleTests
 
     Private main As frmMain = Start()
-
-    Public Sub New()
-        main.sideBarMenu.SelectedPane = main.sbpScheduler
-        Application.DoEvents()
-    End Sub
 
     Private Function Picker(ByVal name As String) As DateTimePicker
         Return Field(Of DateTimePicker)(main, name)

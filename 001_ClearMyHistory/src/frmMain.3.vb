@@ -98,6 +98,8 @@ Partial Public Class frmMain
         addPanel(panSettings)
         addPanel(panWinFiles)
         addPanel(panWinSettings)
+        ' Mono's date pickers have no Text until their handle exists, and Save and the weekly timer read it.
+        Dim pickerHandles() As IntPtr = {dtEveryHour.Handle, dtEveryMinute.Handle, dtHour.Handle}
 
         sideBarMenu.SelectedPane = sbpIE
         panIE.Visible = True
