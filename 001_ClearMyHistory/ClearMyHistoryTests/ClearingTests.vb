@@ -26,12 +26,16 @@ Public Class ClearingTests
         Return file
     End Function
 
-    Private Shared Function Key(ByVal path As String, ByVal ParamArray values() As String) As RegistryKey
-        Dim k As RegistryKey = Registry.CurrentUser.CreateSubKey(path)
-        For Each v As String In values
-            k.SetValue(v, "entry " & v)
-        Next
-        Return k
+    ''' <summary>
+    ''' Writes the values and returns the path. Mono marks a key object deleted once the program closes the same key, so tests reopen it.
+    ''' </summary>
+    Private Shared Function Key(ByVal path As String, ByVal ParamArray values() As String) As String
+        Using k As RegistryKey = Registry.CurrentUser.CreateSubKey(path)
+            For Each v As String In values
+                k.SetValue(v, "entry " & v)
+            Next
+        End Using
+        Return path
     End Function
 
     <Fact>
@@ -42,6 +46,12 @@ Public Class ClearingTests
         Registry.LocalMachine.CreateSubKey("Software\Microsoft\Internet Explorer").SetValue("Version", "8.0.6001")
         Assert.Equal({"Stored password successfully cleared."}, Click("btnIEDelStorPass"))
         Assert.ThrowsAny(Of Exception)(Sub() Click("btnIEDelCook"))
+
+        Dim cache As String = Directory.CreateDirectory(Path.Combine(profile, "cache")).FullName
+        IO.File.WriteAllText(Path.Combine(cache, "a.gif"), "x")
+        IO.File.WriteAllText(Path.Combine(cache, "Cookie:user@site"), "x")
+        main.DeleteSystemFilesFolders(cache, "Temp")
+        Assert.Equal({Path.Combine(cache, "Cookie:user@site")}, Directory.GetFiles(cache))
         main.Close()
     End Sub
 
@@ -102,7 +112,13 @@ Public Class ClearingTests
         Assert.Equal({"Browser history successfully cleared."}, Click("btnNetClrBrowHist"))
         Assert.Equal({"Browser cookies successfully cleared."}, Click("btnNetDelCook"))
         Assert.Equal({"Stored password successfully cleared."}, Click("btnNetDelStorPass"))
-        Assert.Equal({"Temporary internet files successfully cleared."}, Click("btnNetDelTempIntFile"))
+        Directory.CreateDirectory("/CACHE")
+        Try
+            Assert.Equal({"Temporary internet files successfully cleared."}, Click("btnNetDelTempIntFile"))
+            Assert.True(Directory.Exists("/CACHE"), "a CACHE folder outside the profile is kept")
+        Finally
+            Directory.Delete("/CACHE", True)
+        End Try
         Assert.All(files, Sub(f) Assert.Equal("", IO.File.ReadAllText(f)))
         Assert.False(Directory.Exists(cache))
         main.Close()
@@ -110,7 +126,7 @@ Public Class ClearingTests
 
     <Fact>
     Public Sub WindowsHistoryIsCleared()
-        Dim keys As RegistryKey() = {
+        Dim keys As String() = {
             Key("Software\Microsoft\Windows\CurrentVersion\Explorer\RunMRU", "a", "MRUList"),
             Key("Software\Microsoft\Search Assistant\ACMRU", "5603"),
             Key("Software\Microsoft\Windows\CurrentVersion\Explorer\UserAssist", "count")}
@@ -124,7 +140,7 @@ Public Class ClearingTests
         Assert.Equal({"Open/Save file dialog history successfully cleared."}, Click("btnClearOpenSave"))
         Assert.Equal({"Recent document history successfully cleared."}, Click("btnRecentDoc"))
 
-        Assert.All(keys, Sub(k) Assert.Empty(k.GetValueNames()))
+        Assert.All(keys, Sub(k) Assert.Empty(Registry.CurrentUser.OpenSubKey(k).GetValueNames()))
         Assert.Null(Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\ComDlg32\OpenSaveMRU"))
         Assert.DoesNotContain("secret", IO.File.ReadAllText(recent))
         main.Close()
@@ -153,18 +169,18 @@ Public Class ClearingTests
 
     <Fact>
     Public Sub ApplicationHistoryIsCleared()
-        Dim toolbar As RegistryKey = Key("Software\AppDataLow\Software\Microsoft\MSN\Toolbar\versionindependent\msntb\SearchHistory", "History")
+        Dim toolbar As String = Key("Software\AppDataLow\Software\Microsoft\MSN\Toolbar\versionindependent\msntb\SearchHistory", "History")
         Registry.ClassesRoot.CreateSubKey("Word.Application\CurVer").SetValue("", "Word.Application.12")
-        Dim word As RegistryKey = Key("Software\Microsoft\Office\12.0\Word\File MRU", "Item 1")
-        Dim media As RegistryKey = Key("Software\Microsoft\MediaPlayer\Player\RecentFileList", "File0")
+        Dim word As String = Key("Software\Microsoft\Office\12.0\Word\File MRU", "Item 1")
+        Dim media As String = Key("Software\Microsoft\MediaPlayer\Player\RecentFileList", "File0")
         Dim google As String = Path.GetDirectoryName(Make("Local Settings/Application Data/Google/Google Desktop/index"))
 
         Assert.ThrowsAny(Of Exception)(Sub() Click("btnClearToolbar"))
-        Assert.Equal("", toolbar.GetValue("History"))
+        Assert.Equal("", Registry.CurrentUser.OpenSubKey(toolbar).GetValue("History"))
         Assert.Equal({"Microsoft office recent file list history successfully cleared."}, Click("btnClearOffice"))
-        Assert.Empty(word.GetValueNames())
+        Assert.Empty(Registry.CurrentUser.OpenSubKey(word).GetValueNames())
         Assert.Equal({"Windows Media Player recent file list history successfully cleared."}, Click("btnMediaPlayer"))
-        Assert.Empty(media.GetValueNames())
+        Assert.Empty(Registry.CurrentUser.OpenSubKey(media).GetValueNames())
         Assert.Equal({"Google Desktop history successfully cleared."}, Click("btnClearGoogle"))
         Assert.False(Directory.Exists(google))
         main.Close()

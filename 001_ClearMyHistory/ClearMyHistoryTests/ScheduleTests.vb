@@ -67,6 +67,10 @@ Public Class ScheduleTests
         Assert.Equal("Friday", Field(Of ComboBox)(main, "cbDaysOfWeek").SelectedItem)
         Assert.Equal(New TimeSpan(22, 30, 0), Picker("dtHour").Value.TimeOfDay)
         Assert.Equal(Shortcut.CtrlF5, Field(Of SystemHotkey)(main, "objClearAll").Shortcut)
+
+        Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\Microsoft\Windows\CurrentVersion\Group Policy\State\Machine\Scripts")
+        said = Answer(Sub() Field(Of ToolStripButton)(main, "tsbtnSave").PerformClick())
+        Assert.Equal("Error Saving Settings.", said.First().Trim())
         main.Close()
     End Sub
 
@@ -83,6 +87,20 @@ Public Class ScheduleTests
                                              End Sub, DialogResult.Yes)
         Assert.Equal({"Are you sure you want to clear all history?", "All History Successfully Cleared"}, said)
         Assert.False(Clipboard.ContainsText())
+
+        main.userProfile = Directory.CreateDirectory("profile").FullName
+        Directory.CreateDirectory("profile/Application Data/mozilla/Profiles/default/ab12.slt")
+        main.chkNetDelTempIntFile.Checked = True
+        Directory.CreateDirectory("/CACHE")
+        Try
+            Answer(Sub()
+                       Field(Of ToolStripButton)(main, "tsbtnClearAll").PerformClick()
+                       WaitForClear()
+                   End Sub, DialogResult.Yes)
+            Assert.True(Directory.Exists("/CACHE"), "a CACHE folder outside the profile is kept")
+        Finally
+            Directory.Delete("/CACHE", True)
+        End Try
         main.Close()
     End Sub
 

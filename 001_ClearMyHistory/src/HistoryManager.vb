@@ -56,7 +56,7 @@ Friend Class HistoryManager
                 Next
 
                 UIForm.DeleteRegistryValues("HKEY_CURRENT_USER\software\microsoft\internet explorer\typedurls\*")
-                UIForm.DeleteRegistryValues("HKEY_CURRENT_USER\software\microsoft\internet explorer\SerachUrl\*")
+                UIForm.DeleteRegistryValues("HKEY_CURRENT_USER\software\microsoft\internet explorer\SearchUrl\*")
 
                 UIForm.DeleteSystemFilesFolders(Environment.GetFolderPath(Environment.SpecialFolder.History), "History")
                 UIForm.DeleteSystemFilesFolders(Environment.GetFolderPath(Environment.SpecialFolder.InternetCache), "Temp")
@@ -595,8 +595,8 @@ Friend Class HistoryManager
                         End If
 
                         ' netTempIntFile is empty when prefs.js is missing or holds no cache
-                        ' directory entry.
-                        If (Directory.Exists(netTempIntFile & "\CACHE") = True) Then
+                        ' directory entry, and then no CACHE folder is deleted.
+                        If (netTempIntFile <> "" AndAlso Directory.Exists(netTempIntFile & "\CACHE") = True) Then
                             Directory.Delete(netTempIntFile & "\CACHE", True)
                         End If
                     End If
@@ -766,6 +766,7 @@ Friend Class HistoryManager
                 Dim ClearMsnToolBar As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\AppDataLow\Software\Microsoft\MSN\Toolbar\versionindependent\msntb\SearchHistory", True)
                 If Not ClearMsnToolBar Is Nothing Then
                     ClearMsnToolBar.SetValue("History", "")
+                    ClearMsnToolBar.Close()
                 End If
 
                 'Google Tool Bar

@@ -217,6 +217,7 @@ Public Class Util
                 Catch ex As Exception
                 End Try
             End If
+            rkey.Close()
         End If
     End Sub
 
@@ -601,13 +602,14 @@ Public Class Util
 
                 ' starting the service
                 intErrorOccured = StartService(svcHandle, 0, Nothing)
+                CloseServiceHandle(svcHandle)
+                CloseServiceHandle(scmHandle)
 
                 ' intErrorOccured should be greater than zero.
                 If intErrorOccured = 0 Then
                     Return False
                 End If
 
-                CloseServiceHandle(scmHandle)
                 Return True
             Else
                 Return False
@@ -644,6 +646,7 @@ Public Class Util
             ' DeleteService only marks the service for deletion. A running service is removed
             ' after it stops and its handles are closed.
             Dim retval As Integer = DeleteService(svcHandle)
+            CloseServiceHandle(svcHandle)
             If Not retval = 0 Then
                 'everything has worked as expected...
                 CloseServiceHandle(scmHandle)
@@ -654,6 +657,7 @@ Public Class Util
             End If
 
         Else
+            CloseServiceHandle(scmHandle)
             Return False
         End If
     End Function

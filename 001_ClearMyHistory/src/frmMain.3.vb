@@ -418,7 +418,7 @@ Partial Public Class frmMain
                 Catch ex As Exception
                 End Try
             End If
-
+            objMainKey.Close()
         End If
 
     End Sub
@@ -462,7 +462,7 @@ Partial Public Class frmMain
                 '*******Check the Files starts from cooki because we dont want to delete cookies from temp
                 If strType = "Temp" Then
                     ' In "Temp" mode, cookie entries kept in the cache folder are skipped.
-                    If strFilesFolder1.Name.Substring(0, 7) = "Cookie:" Then
+                    If strFilesFolder1.Name.StartsWith("Cookie:") Then
                         Continue For
                     End If
                 End If
@@ -499,7 +499,7 @@ Partial Public Class frmMain
         ' Typed addresses are removed from the registry before the History and cache folders are
         ' walked.
         DeleteRegistryValues("HKEY_CURRENT_USER\software\microsoft\internet explorer\typedurls\*")
-        DeleteRegistryValues("HKEY_CURRENT_USER\software\microsoft\internet explorer\SerachUrl\*")
+        DeleteRegistryValues("HKEY_CURRENT_USER\software\microsoft\internet explorer\SearchUrl\*")
         DeleteSystemFilesFolders(System.Environment.GetFolderPath(System.Environment.SpecialFolder.History), "History")
         ' Passing "Temp" makes the cache walk keep cookie files.
         DeleteSystemFilesFolders(System.Environment.GetFolderPath(System.Environment.SpecialFolder.InternetCache), "Temp")
@@ -517,6 +517,7 @@ Partial Public Class frmMain
             objRegistryKey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Internet Explorer", False)
             If Not objRegistryKey Is Nothing Then
                 Dim Ver As String = CStr(objRegistryKey.GetValue("Version"))
+                objRegistryKey.Close()
                 Dim aryVer() As String
                 aryVer = Ver.Split(".")
                 If CInt(aryVer(0)) >= 7 Then

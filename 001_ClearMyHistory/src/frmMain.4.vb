@@ -479,7 +479,7 @@ Partial Public Class frmMain
 
         End If
 
-        If Directory.Exists(histFolder + "\CACHE") Then
+        If histFolder <> "" AndAlso Directory.Exists(histFolder + "\CACHE") Then
             Directory.Delete(histFolder + "\CACHE", True)
         End If
 

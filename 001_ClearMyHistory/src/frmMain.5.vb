@@ -100,8 +100,8 @@ Partial Public Class frmMain
 				Microsoft.Win32.Registry.LocalMachine.DeleteSubKey(regLocation & "\" & "DeleteIndex", False)
 				Dim regKey, subKey As Microsoft.Win32.RegistryKey
 				' Writing under HKLM needs admin rights. If access is denied, or the Scripts key
-				' is absent and OpenSubKey returns Nothing, the next lines throw. In this branch
-				' that error is swallowed silently.
+				' is absent and OpenSubKey returns Nothing, the next lines throw, and the Catch
+				' reports it as the other branch does.
 				regKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(regLocation, True)
 				subKey = regKey.CreateSubKey("DeleteIndex")
 				subKey.SetValue("DeleteIndex", "1", RegistryValueKind.String)
@@ -109,7 +109,11 @@ Partial Public Class frmMain
 				'Retrieve the DeleteIndex subkey
 				Dim tempKey As Microsoft.Win32.RegistryKey
 				tempKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(regLocation & "\" & "DeleteIndex")
+				tempKey.Close()
+				subKey.Close()
+				regKey.Close()
 			Catch
+				MessageBox.Show("   Error Saving Settings.   ", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 			End Try
 
 			'This Method Will Perform The Actual Installation
@@ -130,8 +134,10 @@ Partial Public Class frmMain
 				'Retrieve the DeleteIndex subkey
 				Dim tempKey As Microsoft.Win32.RegistryKey
 				tempKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(regLocation & "\" & "DeleteIndex")
+				tempKey.Close()
+				subKey.Close()
+				regKey.Close()
 			Catch
-				' Only the unchecked branch reports a registry failure to the user.
 				MessageBox.Show("   Error Saving Settings.   ", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 			End Try
 		End If

@@ -85,7 +85,7 @@ Public Class API
          (ByVal hFind As IntPtr, ByRef lpGroupId As Long, ByVal lpReserved As IntPtr) As Boolean
 
     Public Declare Auto Function DeleteFile Lib "kernel32" _
-         (ByVal lpFileName As String) As Int64
+         (ByVal lpFileName As String) As Boolean
 
     ''' <summary>
     ''' The offsets assume 4-byte pointers, so this layout matches only a 32-bit process.
