@@ -1,4 +1,7 @@
 using System.ComponentModel;
+using System.Drawing;
+using System.Reflection;
+using Talterex.WinForms.Controls.ShortcutBarBase.Design;
 using System.ComponentModel.Design;
 using System.Windows.Forms;
 using Talterex.WinForms.Controls.ShortcutBarBase;
@@ -32,5 +35,14 @@ public class DesignerTests
 
         host.DestroyComponent(bar.Panes[1]);
         Assert.Single(bar.Panes);
+
+        BindingFlags flags = BindingFlags.NonPublic | BindingFlags.Instance;
+        bar.Size = new Size(200, 400);
+        Rectangle expand = ((IShortcutBarItem)typeof(ShortcutBar).GetField("expandButton", flags).GetValue(bar)).ItemRectangle;
+        typeof(Control).GetMethod("OnMouseUp", flags).Invoke(bar, new object[] { new MouseEventArgs(MouseButtons.Right, 1, expand.X + 2, expand.Y + 2, 0) });
+
+        ComponentDesigner loose = (ComponentDesigner)host.GetDesigner(host.CreateComponent(typeof(ShortcutBarPane)));
+        typeof(ShortcutBarPaneDesigner).GetMethod("OnContextMenu", flags).Invoke(loose, new object[] { 0, 0 });
+        Assert.False(loose.Verbs[0].Enabled || loose.Verbs[1].Enabled);
     }
 }

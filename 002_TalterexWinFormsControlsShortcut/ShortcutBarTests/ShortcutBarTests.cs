@@ -44,19 +44,23 @@ public class ShortcutBarTests
         using (Form form = new Form())
         {
             ShortcutBar bar = NewBar(3);
+            Assert.Same(bar.Panes[0], bar.SelectedPane);
             form.Controls.Add(bar);
             form.Show();
             int raised = 0;
             bar.SelectedPaneChanged += delegate { raised++; };
 
-            bar.SelectedPane = bar.Panes[0];
             bar.SelectedPane = bar.Panes[2];
 
-            Assert.Equal(2, raised);
+            Assert.Equal(1, raised);
             Assert.Same(bar.Panes[2], bar.GetSelectedItem());
             Assert.True(((Control)bar.Panes[2]).Visible);
             Assert.False(((Control)bar.Panes[0]).Visible);
             Assert.Equal(ShortcutBar.CaptionHeight + 1, bar.Panes[2].Top);
+
+            bar.SelectedPane = null;
+            Assert.Equal(2, raised);
+            Assert.False(((Control)bar.Panes[2]).Visible);
         }
     }
 
@@ -89,6 +93,10 @@ public class ShortcutBarTests
         bar.ReorderPane(last, 0);
         Assert.Same(last, bar.Panes[0]);
         Assert.True(last.ItemRectangle.Top < bar.Panes[1].ItemRectangle.Top);
+        bar.ReorderPane(last, 3);
+        Assert.ThrowsAny<ArgumentException>(() => bar.ReorderPane(new ShortcutBarPane(), 0));
+        Assert.Same(last, bar.Panes[0]);
+        Assert.Equal(3, bar.Panes.Count);
 
         bar.SelectedPane = last;
         bar.Panes.Remove(last);
@@ -136,6 +144,10 @@ public class ShortcutBarTests
         bar.Theme = ShortcutBarTheme.OfficeXP;
         ThemeManager.Theme = PaintTheme.Office2007;
         Assert.IsType<Talterex.WinForms.Controls.ShortcutBarBase.Themes.ShortcutBarThemeOfficeXP>(bar.GetTheme());
+
+        bar.Dispose();
+        Delegate handlers = (Delegate)typeof(ThemeManager).GetField("ThemeChanged", BindingFlags.NonPublic | BindingFlags.Static).GetValue(null);
+        Assert.DoesNotContain(handlers == null ? new Delegate[0] : handlers.GetInvocationList(), h => h.Target == bar);
     }
 
     [Fact]

@@ -575,7 +575,7 @@ namespace Talterex.WinForms.Controls.ShortcutBarBase
 				return;
 			}
 			
-			if (item.IsItemExpandButton())
+			if (item != null && item.IsItemExpandButton())
 			{
 				OnExpandButtonDown(item);
 				return;
@@ -1237,9 +1237,9 @@ namespace Talterex.WinForms.Controls.ShortcutBarBase
 			pane.Hide();
 			pane.shortcutBar = this;
 			
-			// The first item inserted becomes the selection. Each pane starts hidden until it is
+			// The first pane inserted becomes the selection. Each pane starts hidden until it is
 			// selected and laid out.
-			if (items.Count == 1)
+			if (panes.Count == 1)
 				SelectItem(pane);
 
 			Reposition();
@@ -1592,6 +1592,10 @@ namespace Talterex.WinForms.Controls.ShortcutBarBase
 				{
 					expandButtonPopupMenu.Dispose();
 				}
+
+				GlobalEventManager.Instance.IconTitleFontChanged -= new EventHandler(GlobalEventManager_IconTitleFontChanged);
+				GlobalEventManager.Instance.ThemeChanged -= new EventHandler(GlobalEventManager_ThemeChanged);
+				ThemeManager.ThemeChanged -= new EventHandler(ThemeManager_ThemeChanged);
 			}
 
 			base.Dispose(disposing);

@@ -67,19 +67,24 @@ namespace Talterex.WinForms.Controls.ShortcutBarBase
 
 		public void ReorderPane(ShortcutBarPane pane, int newindex)
 		{
-			if (newindex < 0 )
+			// newindex counts positions after the pane is taken out, so it must stay below Count.
+			if (newindex < 0 || newindex >= Count)
 				return ;
 
 			// Silences OnRemoveComplete so the bar never hears of a removal while the pane only
 			// moves.
 			suppressNotifications = true ;
 
-			List.Remove(pane);
+			try
+			{
+				List.Remove(pane);
 			
-			// newindex counts positions after the pane was taken out, so it may be at most Count.
-			this.List.Insert(newindex, pane); 
-
-			suppressNotifications = false ;
+				this.List.Insert(newindex, pane); 
+			}
+			finally
+			{
+				suppressNotifications = false ;
+			}
 		}
 	}
 }

@@ -83,7 +83,7 @@ namespace Talterex.WinForms.Controls.ShortcutBarBase.Design
             // designer show its own verbs.
             if (e.Button == MouseButtons.Right)
             {
-                if (shortcutBarItem != null)
+                if (shortcutBarItem is System.ComponentModel.Component)
                 {
                     ShortcutBarPaneDesigner shortcutBarPaneDesigner = designerHost.GetDesigner((System.ComponentModel.Component)shortcutBarItem) as ShortcutBarPaneDesigner;
                     if (shortcutBarPaneDesigner != null)

@@ -113,6 +113,13 @@ namespace Talterex.WinForms.Controls.ShortcutBarBase.Design
                     this.shortcutBarPane.ShortcutBar.ReorderPane(shortcutBarPane, shortcutBarPane.GetPaneIndex() + 1);
         }
 
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing)
+                borderPen.Dispose();
+            base.Dispose(disposing);
+        }
+
         protected override void OnContextMenu(int x, int y)
         {
             // Updates the availability of the verbs
@@ -121,12 +128,12 @@ namespace Talterex.WinForms.Controls.ShortcutBarBase.Design
         }
 
         /// <summary>
-        /// Requires the pane to belong to a bar, since ShortcutBar is read without a null check.
+        /// A pane that belongs to no bar counts as one of none, so both moves are disabled.
         /// </summary>
         private void UpdateVerbsStatus()
         {
             int paneIndex = shortcutBarPane.GetPaneIndex();
-            int paneCnt = shortcutBarPane.ShortcutBar.Panes.Count;
+            int paneCnt = shortcutBarPane.ShortcutBar != null ? shortcutBarPane.ShortcutBar.Panes.Count : 0;
             // Enable the appropriate menu commands by setting their Enabled property.
             Verbs[MoveUpItemIndex].Enabled = (paneIndex > 0);
             // With 3 panes, index 2 gets Move Down disabled because 2 < 2 is false.

@@ -242,6 +242,7 @@ namespace Talterex.WinForms.Controls.ShortcutBarBase.Themes
                 Rectangle rect = new Rectangle(location, size);
 
                 g.DrawImage(image, rect, 0, 0, image.Width, image.Height, GraphicsUnit.Pixel, imgAttr);
+                imgAttr.Dispose();
             }
         }
 
@@ -252,6 +253,9 @@ namespace Talterex.WinForms.Controls.ShortcutBarBase.Themes
         /// </summary>
         public virtual void RecreateFonts(ShortcutBar shortcutBar)
         {
+            if (subcaptionFont != null)
+                subcaptionFont.Dispose();
+
             if (shortcutBar != null)
             {
                 Win32API.LOGFONT lf = new Win32API.LOGFONT();

@@ -234,8 +234,10 @@ namespace Talterex.WinForms.Controls.ShortcutBarBase.Themes
         public override void RecreateFonts(ShortcutBar shortcutBar)
         {
             base.RecreateFonts(shortcutBar);
-            // Derives a bold copy of the font the base class just created.
-            subcaptionFont = new Font(subcaptionFont, FontStyle.Bold);
+            // Derives a bold copy of the font the base class just created, which is then let go.
+            Font regularFont = subcaptionFont;
+            subcaptionFont = new Font(regularFont, FontStyle.Bold);
+            regularFont.Dispose();
         } 
         
     }
