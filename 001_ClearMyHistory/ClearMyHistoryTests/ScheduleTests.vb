@@ -34,7 +34,8 @@ Public Class ScheduleTests
     <Fact>
     Public Sub SaveWritesSettingsThatComeBackAtTheNextStart()
         Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
-        Dim memory As RegistryKey = Registry.LocalMachine.CreateSubKey("SYSTEM\CurrentControlSet\Control\Session Manager\Memory Management")
+        Dim memory As String = "SYSTEM\CurrentControlSet\Control\Session Manager\Memory Management"
+        Registry.LocalMachine.CreateSubKey(memory).Close()
         Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Group Policy\State\Machine\Scripts")
         Dim services As String = Path.Combine(Environment.CurrentDirectory, "services.log")
         Environment.SetEnvironmentVariable("SERVICES_LOG", services)
@@ -52,7 +53,7 @@ Public Class ScheduleTests
                                                  Field(Of ToolStripButton)(main, "tsbtnSave").PerformClick()
                                              End Sub)
         Assert.Equal("Settings Saved Successfully.", said.Last().Trim())
-        Assert.Equal(1, memory.GetValue("ClearPageFileAtShutdown"))
+        Assert.Equal(1, Registry.LocalMachine.OpenSubKey(memory).GetValue("ClearPageFileAtShutdown"))
         Dim run As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
         Assert.Contains(run.GetValueNames(), Function(n) CStr(run.GetValue(n)).EndsWith(" Auto"))
         Assert.Equal("1", Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Group Policy\State\Machine\Scripts\DeleteIndex").GetValue("DeleteIndex"))

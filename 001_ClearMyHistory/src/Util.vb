@@ -97,6 +97,7 @@ Public Class Util
             ' writes it fresh with the current executable path.
             If exists Then rkeyRun.DeleteValue(strAppName)
             If blnSet Then rkeyRun.SetValue(strAppName, strAppPath)
+            rkeyRun.Close()
         End If
     End Sub
 
@@ -259,6 +260,7 @@ Public Class Util
                 rkey.SetValue("ClearPageFileAtShutdown", value)
             Catch ex As Exception
             End Try
+            rkey.Close()
         End If
     End Sub
 

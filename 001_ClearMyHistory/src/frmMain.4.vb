@@ -771,6 +771,7 @@ Partial Public Class frmMain
         Dim rk As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\AppDataLow\Software\Microsoft\MSN\Toolbar\versionindependent\msntb\SearchHistory", True)
         If Not rk Is Nothing Then
             rk.SetValue("History", "")
+            rk.Close()
         End If
 
         Dim lCacheEntries As IO.FileInfo()
