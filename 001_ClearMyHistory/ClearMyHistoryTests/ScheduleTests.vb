@@ -82,26 +82,21 @@ Public Class ScheduleTests
         Assert.Equal({"Are you sure you want to clear all history?"}, Answer(Sub() Field(Of ToolStripButton)(main, "tsbtnClearAll").PerformClick(), DialogResult.No))
         Assert.True(Clipboard.ContainsText())
 
-        Dim said As List(Of String) = Answer(Sub()
-                                                 Field(Of ToolStripButton)(main, "tsbtnClearAll").PerformClick()
-                                                 WaitForClear()
-                                             End Sub, DialogResult.Yes)
-        Assert.Equal({"Are you sure you want to clear all history?", "All History Successfully Cleared"}, said)
-        Assert.False(Clipboard.ContainsText())
-
         main.userProfile = Directory.CreateDirectory("profile").FullName
         Directory.CreateDirectory("profile/Application Data/mozilla/Profiles/default/ab12.slt")
         main.chkNetDelTempIntFile.Checked = True
         Directory.CreateDirectory("/CACHE")
         Try
-            Answer(Sub()
-                       Field(Of ToolStripButton)(main, "tsbtnClearAll").PerformClick()
-                       WaitForClear()
-                   End Sub, DialogResult.Yes)
+            Dim said As List(Of String) = Answer(Sub()
+                                                     Field(Of ToolStripButton)(main, "tsbtnClearAll").PerformClick()
+                                                     WaitForClear()
+                                                 End Sub, DialogResult.Yes)
+            Assert.Equal({"Are you sure you want to clear all history?", "All History Successfully Cleared"}, said)
             Assert.True(Directory.Exists("/CACHE"), "a CACHE folder outside the profile is kept")
         Finally
             Directory.Delete("/CACHE", True)
         End Try
+        Assert.False(Clipboard.ContainsText())
         main.Close()
     End Sub
 

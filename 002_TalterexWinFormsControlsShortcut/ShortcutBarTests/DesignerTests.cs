@@ -1,10 +1,10 @@
 using System.ComponentModel;
+using System.ComponentModel.Design;
 using System.Drawing;
 using System.Reflection;
-using Talterex.WinForms.Controls.ShortcutBarBase.Design;
-using System.ComponentModel.Design;
 using System.Windows.Forms;
 using Talterex.WinForms.Controls.ShortcutBarBase;
+using Talterex.WinForms.Controls.ShortcutBarBase.Design;
 using Xunit;
 
 public class DesignerTests

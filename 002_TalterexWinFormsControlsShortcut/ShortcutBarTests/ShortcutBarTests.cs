@@ -7,6 +7,9 @@ using Talterex.WinForms.Common;
 using Talterex.WinForms.Controls.ShortcutBarBase;
 using Xunit;
 
+// Controls share static fonts and themes, and WinForms runs on one thread, so test classes run one at a time.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
 public class ShortcutBarTests
 {
     static ShortcutBar NewBar(int panes)
