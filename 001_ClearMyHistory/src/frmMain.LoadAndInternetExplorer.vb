@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Microsoft.Win32
 Imports xcore
-Imports Talterex.WinForms.ShortcutBar
+Imports Talterex.WinForms.Controls.ShortcutBarBase
 Imports fsButton
 Imports ClearHistoryLib
 

@@ -1,6 +1,5 @@
 Imports System.IO
 Imports Microsoft.Win32
-Imports Clear_History
 
 
 Partial Public Class frmMain

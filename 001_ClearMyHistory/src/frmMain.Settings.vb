@@ -1,7 +1,7 @@
 #Region " Imports "
 
 Imports xcore
-Imports xCore.MyAppContext
+Imports xcore.MyAppContext
 Imports ClearHistoryLib.SystemHotkey
 Imports System.Data.DataSet
 Imports System.Threading

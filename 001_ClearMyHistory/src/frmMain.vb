@@ -12,16 +12,12 @@ Imports System.Data.SqlTypes
 Imports Microsoft.Win32
 
 Imports ClearHistoryLib
-Imports xCore
-Imports xcore.Common
+Imports xcore
 
 Imports Microsoft  ' Microsoft Namespace functions
 Imports Talterex.WinForms.Controls.ShortcutBarBase
 
-Imports ClearMyHistory.Constants
-
 Imports ClearMyHistory.CustomTabControl
-Imports ClearMyHistory.clsFile
 
 #End Region
 
