@@ -118,8 +118,8 @@ Public Class Util
         End Try
     End Sub
 
-    Public Sub DelSample()
-        'Look historical of explorer Open and save in library OpenSaveMRU
+    Public Sub DeleteOpenSaveMRU()
+        ' Clears the Explorer Open/Save history kept under OpenSaveMRU
         Try
             ' Removes the whole OpenSaveMRU key with its subkeys. DeleteSubKeyTree throws when
             ' the key is absent, and that case is ignored.
@@ -367,7 +367,7 @@ Public Class Util
     ''' Clears the Open/Save File List
     ''' </summary>
     Public Sub ClearOpenSaveFileList()
-        DelSample()
+        DeleteOpenSaveMRU()
     End Sub
 
     ''' <summary>

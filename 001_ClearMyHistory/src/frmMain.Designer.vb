@@ -49,7 +49,7 @@ Partial Public Class frmMain
         Me.sbpSettings = New Talterex.WinForms.Controls.ShortcutBarBase.ShortcutBarPane
         Me.sbpScheduler = New Talterex.WinForms.Controls.ShortcutBarBase.ShortcutBarPane
         Me.Label7 = New System.Windows.Forms.Label
-        Me.s = New ClearMyHistory.CustomTabControl
+        Me.tcPages = New ClearMyHistory.CustomTabControl
         Me.tpIE = New System.Windows.Forms.TabPage
         Me.panIE = New System.Windows.Forms.Panel
         Me.btnIEClrBrowHist = New fsButton.fsButton
@@ -158,7 +158,7 @@ Partial Public Class frmMain
         Me.tsMainBar.SuspendLayout()
         CType(Me.sideBarMenu, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.sideBarMenu.SuspendLayout()
-        Me.s.SuspendLayout()
+        Me.tcPages.SuspendLayout()
         Me.tpIE.SuspendLayout()
         Me.panIE.SuspendLayout()
         Me.GroupBox4.SuspendLayout()
@@ -488,28 +488,28 @@ Partial Public Class frmMain
         Me.Label7.TabIndex = 48
         Me.Label7.Text = "Copyright © 2008 Example Software, Inc. All Rights Reserved."
         '
-        's
+        'tcPages
         '
-        Me.s.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.tcPages.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.s.Controls.Add(Me.tpIE)
-        Me.s.Controls.Add(Me.tpFireFox)
-        Me.s.Controls.Add(Me.tpOpera)
-        Me.s.Controls.Add(Me.tpNetscape)
-        Me.s.Controls.Add(Me.tpWindows)
-        Me.s.Controls.Add(Me.tpApplications)
-        Me.s.Controls.Add(Me.tpSettings)
-        Me.s.Controls.Add(Me.TabPage1)
-        Me.s.Controls.Add(Me.TabPage2)
-        Me.s.Location = New System.Drawing.Point(183, 83)
-        Me.s.Name = "s"
-        Me.s.PageEndColor = System.Drawing.Color.Transparent
-        Me.s.PageStartColor = System.Drawing.Color.Transparent
-        Me.s.SelectedIndex = 0
-        Me.s.Size = New System.Drawing.Size(447, 241)
-        Me.s.TabIndex = 45
-        Me.s.Visible = False
+        Me.tcPages.Controls.Add(Me.tpIE)
+        Me.tcPages.Controls.Add(Me.tpFireFox)
+        Me.tcPages.Controls.Add(Me.tpOpera)
+        Me.tcPages.Controls.Add(Me.tpNetscape)
+        Me.tcPages.Controls.Add(Me.tpWindows)
+        Me.tcPages.Controls.Add(Me.tpApplications)
+        Me.tcPages.Controls.Add(Me.tpSettings)
+        Me.tcPages.Controls.Add(Me.TabPage1)
+        Me.tcPages.Controls.Add(Me.TabPage2)
+        Me.tcPages.Location = New System.Drawing.Point(183, 83)
+        Me.tcPages.Name = "tcPages"
+        Me.tcPages.PageEndColor = System.Drawing.Color.Transparent
+        Me.tcPages.PageStartColor = System.Drawing.Color.Transparent
+        Me.tcPages.SelectedIndex = 0
+        Me.tcPages.Size = New System.Drawing.Size(447, 241)
+        Me.tcPages.TabIndex = 45
+        Me.tcPages.Visible = False
         '
         'tpIE
         '
@@ -1634,7 +1634,7 @@ Partial Public Class frmMain
         Me.Controls.Add(Me.sideBarMenu)
         Me.Controls.Add(Me.tsMainBar)
         Me.Controls.Add(Me.myTitleBar)
-        Me.Controls.Add(Me.s)
+        Me.Controls.Add(Me.tcPages)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
@@ -1648,7 +1648,7 @@ Partial Public Class frmMain
         Me.tsMainBar.PerformLayout()
         CType(Me.sideBarMenu, System.ComponentModel.ISupportInitialize).EndInit()
         Me.sideBarMenu.ResumeLayout(False)
-        Me.s.ResumeLayout(False)
+        Me.tcPages.ResumeLayout(False)
         Me.tpIE.ResumeLayout(False)
         Me.panIE.ResumeLayout(False)
         Me.panIE.PerformLayout()

@@ -159,7 +159,7 @@ Partial Public Class frmMain
     Friend WithEvents lblLoading As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents lblStatus As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents lblCopyRight As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents s As CustomTabControl
+    Friend WithEvents tcPages As CustomTabControl
     Friend WithEvents tpIE As System.Windows.Forms.TabPage
     Friend WithEvents tpFireFox As System.Windows.Forms.TabPage
     Friend WithEvents tpOpera As System.Windows.Forms.TabPage
