@@ -849,8 +849,8 @@ Partial Public Class frmMain
         ' Converts the two pickers to milliseconds. For example, 1 h 30 min gives 1 × 3,600,000 +
         ' 30 × 60,000 = 5,400,000. The largest value, 23 h 59 min, is 86,340,000, which fits in an
         ' Integer.
-        EveryHour = Convert.ToDateTime(Me.dtEveryHour.Value).Hour * 60 * 60 * 1000
-        EveryMinute = (Convert.ToDateTime(Me.dtEveryMinute.Value).Minute * 60) * 1000
+        EveryHour = Me.dtEveryHour.Value.Hour * 60 * 60 * 1000
+        EveryMinute = (Me.dtEveryMinute.Value.Minute * 60) * 1000
         totalMilliSeconds = EveryHour + EveryMinute
 
         ' Zero is rejected and the Interval is left unchanged. A Windows Forms Timer throws for an
@@ -866,8 +866,8 @@ Partial Public Class frmMain
     Private Sub dtEveryMinute_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles dtEveryMinute.Validating
         ' Uses the same calculation as dtEveryHour_Validating, so the interval is recomputed from
         ' both pickers whichever one loses focus.
-        EveryHour = Convert.ToDateTime(Me.dtEveryHour.Value).Hour * 60 * 60 * 1000
-        EveryMinute = (Convert.ToDateTime(Me.dtEveryMinute.Value).Minute * 60) * 1000
+        EveryHour = Me.dtEveryHour.Value.Hour * 60 * 60 * 1000
+        EveryMinute = (Me.dtEveryMinute.Value.Minute * 60) * 1000
         totalMilliSeconds = EveryHour + EveryMinute
 
         If totalMilliSeconds = 0 Then

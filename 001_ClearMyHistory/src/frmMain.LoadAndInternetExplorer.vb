@@ -30,7 +30,7 @@ Partial Public Class frmMain
             blnCheckchange = True
             Dim sysDir2 As String
 
-            sysDir2 = Environment.SystemDirectory.ToString()
+            sysDir2 = Environment.SystemDirectory
             ''
             Dim drivech As String = Strings.Left(sysDir2, 1)
             ' Only drives C and D set userProfile. A system directory on any other drive leaves it
@@ -68,8 +68,8 @@ Partial Public Class frmMain
             ' Only the hour of dtEveryHour and the minute of dtEveryMinute are used, and every
             ' other part of each picker value is ignored. For example, 2 and 30 give 7,200,000 +
             ' 1,800,000 = 9,000,000 ms between scheduled runs.
-            EveryHour = Convert.ToDateTime(dtEveryHour.Value).Hour * 60 * 60 * 1000
-            EveryMinute = Convert.ToDateTime(dtEveryMinute.Value).Minute * 60 * 1000
+            EveryHour = dtEveryHour.Value.Hour * 60 * 60 * 1000
+            EveryMinute = dtEveryMinute.Value.Minute * 60 * 1000
 
             totalMilliSeconds = EveryHour + EveryMinute
             ' Timer.Interval must be greater than zero, so a total of zero turns the schedule off

@@ -54,7 +54,7 @@ Partial Public Class frmMain
         For Each ctrl In parent.Controls
             If ctrl.GetType Is GetType(CheckBox) Then
                 objRow = dsXmlReadWrite.Tables(0).NewRow
-                objRow(0) = CType(ctrl, CheckBox).Name
+                objRow(0) = ctrl.Name
                 objRow(1) = CType(ctrl, CheckBox).Checked
 
                 ' ControlName is the primary key, so an existing row is removed before the add.
@@ -84,11 +84,11 @@ Partial Public Class frmMain
                     ' Any other value unchecks the box, and a checkbox with no row keeps its
                     ' state.
                     If dsXmlReadWrite.Tables(0).Rows(i)(1).ToString = "True" Then
-                        If CType(ctrl, CheckBox).Name = dsXmlReadWrite.Tables(0).Rows(i)(0).ToString Then
+                        If ctrl.Name = dsXmlReadWrite.Tables(0).Rows(i)(0).ToString Then
                             CType(ctrl, CheckBox).Checked = True
                         End If
                     Else
-                        If CType(ctrl, CheckBox).Name = dsXmlReadWrite.Tables(0).Rows(i)(0).ToString Then
+                        If ctrl.Name = dsXmlReadWrite.Tables(0).Rows(i)(0).ToString Then
                             CType(ctrl, CheckBox).Checked = False
                         End If
                     End If

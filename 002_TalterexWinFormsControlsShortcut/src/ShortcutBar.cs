@@ -1354,9 +1354,8 @@ namespace Talterex.WinForms.Controls.ShortcutBarBase
 				if (selectedPane.CaptionVisible)
 				{
 					Rectangle clientRect = GetClientRectangle();
-					// The caption height of 24 matches CaptionHeight, which Reposition reserves
-					// above the pane.
-					theme.DrawPaneCaption(e.Graphics, selectedPane.Text, new Rectangle(clientRect.Left, clientRect.Top, clientRect.Width, 24), ResolveCaptionFont());
+					// CaptionHeight is the height Reposition reserves above the pane.
+					theme.DrawPaneCaption(e.Graphics, selectedPane.Text, new Rectangle(clientRect.Left, clientRect.Top, clientRect.Width, CaptionHeight), ResolveCaptionFont());
 				}
 			}
 				

@@ -157,7 +157,7 @@ namespace Talterex.WinForms.Controls.ShortcutBarBase
 			get
 			{
 				if (shortcutBar!=null)
-					return (object)shortcutBar.selectedItem==(object)this;
+					return shortcutBar.selectedItem == this;
 				return false;
 			}
 			set
