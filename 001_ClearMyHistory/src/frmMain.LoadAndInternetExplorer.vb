@@ -28,11 +28,11 @@ Partial Public Class frmMain
             ' blnCheckchange stays True while the saved state is loaded, and the Finally block
             ' resets it even when loading throws.
             blnCheckchange = True
-            Dim sysDir2 As String
+            Dim sysDir As String
 
-            sysDir2 = Environment.SystemDirectory
+            sysDir = Environment.SystemDirectory
             ''
-            Dim drivech As String = Strings.Left(sysDir2, 1)
+            Dim drivech As String = Strings.Left(sysDir, 1)
             ' Only drives C and D set userProfile. A system directory on any other drive leaves it
             ' unchanged.
             If drivech.Equals("C") Then ''its c Drive
@@ -426,7 +426,7 @@ Partial Public Class frmMain
         Dim objDirectories As IO.DirectoryInfo
         Dim arrDirectories() As IO.DirectoryInfo
         Dim objFiles() As IO.FileInfo
-        Dim strFilesFolder1 As IO.FileInfo
+        Dim objFile As IO.FileInfo
         Dim iAttributes As IO.FileAttributes
         Dim iFileAttributes As IO.FileAttributes = Nothing
         Dim iDirAttributes As IO.FileAttributes = Nothing
@@ -457,24 +457,24 @@ Partial Public Class frmMain
         Next
         '******we are taking all files into the either temp or  history folder 
         objFiles = objDirectories.GetFiles
-        For Each strFilesFolder1 In objFiles
+        For Each objFile In objFiles
             Try
                 '*******Check the Files starts from cooki because we dont want to delete cookies from temp
                 If strType = "Temp" Then
                     ' In "Temp" mode, cookie entries kept in the cache folder are skipped.
-                    If strFilesFolder1.Name.StartsWith("Cookie:") Then
+                    If objFile.Name.StartsWith("Cookie:") Then
                         Continue For
                     End If
                 End If
-                iFileAttributes = strFilesFolder1.Attributes
-                strFilesFolder1.Attributes = IO.FileAttributes.Normal
+                iFileAttributes = objFile.Attributes
+                objFile.Attributes = IO.FileAttributes.Normal
                 Try
-                    strFilesFolder1.Delete()   ' **** Here we delete the filess from the path
+                    objFile.Delete()   ' **** Here we delete the filess from the path
                 Catch
-                    API.DeleteFile(strFilesFolder1.ToString) '*****Other wise we force to delete the files
+                    API.DeleteFile(objFile.ToString) '*****Other wise we force to delete the files
                 End Try
             Catch ex As Exception
-                strFilesFolder1.Attributes = iFileAttributes
+                objFile.Attributes = iFileAttributes
             End Try
         Next
         ' The top folder itself is never deleted. Only its original attributes are restored.

@@ -780,12 +780,12 @@ namespace Talterex.WinForms.Controls.ShortcutBarBase
 		{
 			try
 			{
-				Win32API.LOGFONT dummy = new Win32API.LOGFONT();
-				if (Utils.GetItemIconTitleLogFont(ref dummy))
+				Win32API.LOGFONT iconTitleLogFont = new Win32API.LOGFONT();
+				if (Utils.GetItemIconTitleLogFont(ref iconTitleLogFont))
 				{
 					// A negative lfHeight gives the character height, so it is negated to get a
 					// positive size that can be compared with baseReferencedFontSize.
-					int capFontSize = -dummy.lfHeight;
+					int capFontSize = -iconTitleLogFont.lfHeight;
 
 					// If the system font changed since the base was recorded, the designer stores
 					// the new size as the base. At run time, the fonts are scaled by the ratio
@@ -802,7 +802,7 @@ namespace Talterex.WinForms.Controls.ShortcutBarBase
 						}
 						else if (LargeFontSupportPolicy == LargeFontSupportPolicy.StickToSystemFont)
 						{
-							float diff = capFontSize / (float)baseReferencedFontSize;
+							float diff = capFontSize / baseReferencedFontSize;
 							Font currentFont = this.Font;
 				
 							this.Font = new Font(currentFont.Name, diff * currentFont.Size, currentFont.Style,		

@@ -66,8 +66,7 @@ namespace Talterex.WinForms.Controls.ShortcutBarBase.Themes
         /// </summary>
         public static ShortcutBarThemeBase CreateTheme(ShortcutBarTheme theme)
         {
-            ShortcutBarTheme themeLt3 = theme;
-            switch (themeLt3)
+            switch (theme)
             {
                 case ShortcutBarTheme.Office2000:
                     return new ShortcutBarThemeOffice2000();                
@@ -95,7 +94,7 @@ namespace Talterex.WinForms.Controls.ShortcutBarBase.Themes
             // Subtracting 8 from the centre centres a 16x16 bitmap. For a 40x30 rectangle at (0,0)
             // the image lands at (12,7).
             Point expandPoint = new Point(((rc.Left + (rc.Width / 2)) - 8), ((rc.Top + (rc.Height / 2)) - 8));
-            g.DrawImage(expandButtonBitmap, (int)expandPoint.X, (int)expandPoint.Y);
+            g.DrawImage(expandButtonBitmap, expandPoint.X, expandPoint.Y);
         }
 
         /// <summary>
