@@ -723,8 +723,8 @@ Friend Class HistoryManager
             If (UIForm.chkWinSearchFile.Checked = True) Then
 
                 UIForm.Invoke(UIForm.UIdelegate, New Object() {"Deleting Windows Find Search History...", True, 3, True})
-                Dim ClearHistRunWcNet As New Util()
-                ClearHistRunWcNet.DeleteFindSearchHistory()
+                Dim WinSearchHistory As New Util()
+                WinSearchHistory.DeleteFindSearchHistory()
 
             End If
 
@@ -772,13 +772,13 @@ Friend Class HistoryManager
                 'Google Tool Bar
                 UIForm.Invoke(UIForm.UIdelegate, New Object() {"Deleting Google Toolbar History...", False, 0, False})
                 If (Directory.Exists(UIForm.userProfile & "\Application Data\Google\Local Search History") = True) Then
-                    Dim dirp As New DirectoryInfo(UIForm.userProfile & "\Application Data\Google\Local Search History")
+                    Dim searchHistoryDir As New DirectoryInfo(UIForm.userProfile & "\Application Data\Google\Local Search History")
                     ' GetFiles with no pattern lists only the top-level files, so subfolders and
                     ' their contents are left as they are.
-                    Dim views As FileInfo() = dirp.GetFiles
-                    Dim view As FileInfo
-                    For Each view In views
-                        Util.MakeEmptyFile(view.FullName)
+                    Dim searchHistoryFiles As FileInfo() = searchHistoryDir.GetFiles
+                    Dim searchHistoryFile As FileInfo
+                    For Each searchHistoryFile In searchHistoryFiles
+                        Util.MakeEmptyFile(searchHistoryFile.FullName)
                     Next
                 End If
 
@@ -807,10 +807,10 @@ Friend Class HistoryManager
             If (UIForm.chkClearOffice.Checked = True) Then
 
                 UIForm.Invoke(UIForm.UIdelegate, New Object() {"Deleting Office Recent Files History...", True, 3, True})
-                Dim offis As New Util()
-                offis.ClearWordRecentFiles()
-                offis.ClearExcelRecentFiles()
-                offis.ClearPowerRecentFiles()
+                Dim OfficeRecentFiles As New Util()
+                OfficeRecentFiles.ClearWordRecentFiles()
+                OfficeRecentFiles.ClearExcelRecentFiles()
+                OfficeRecentFiles.ClearPowerRecentFiles()
 
             End If
             '***************************************************************'

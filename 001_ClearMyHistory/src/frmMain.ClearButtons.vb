@@ -627,9 +627,9 @@ Partial Public Class frmMain
     Private Sub btnClearRun_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnClearRun.Click
         Try
 
-            Dim Utiliies As New Util
+            Dim Utility As New Util
 
-            Utiliies.DeleteRunHistory()
+            Utility.DeleteRunHistory()
 
             ClearHisMessageBox("Windows 'Run' history will be cleared after system reboot.", MessageBoxIcon.Information)
 
