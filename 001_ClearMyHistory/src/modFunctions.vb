@@ -15,7 +15,6 @@ Public Class CheckVersion
         End If
         Dim key As RegistryKey = Nothing
         Dim appId As String = String.Empty
-        Dim appVersion As String = String.Empty
         Dim appVersionNumber As String = "0"
         Try
             key = Registry.ClassesRoot.OpenSubKey(appCurVer, False)
@@ -26,7 +25,7 @@ Public Class CheckVersion
             End If
             ' An empty value name reads the key's default value, which holds the versioned ProgID
             ' such as "Excel.Application.12".
-            appId = key.GetValue(appVersion)
+            appId = key.GetValue("")
 
             ' Only the trailing digits decide: a ProgID ending in 8 or 9 gives "9.0", and one
             ' ending in "12" gives "12.0".
